@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="ConsumptionMarkingDetails.aspx.vb" Inherits="Indent_ConsumptionMarkingDetails" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="ConsumptionMarkingDetails.aspx.vb" Inherits="Indent_ConsumptionMarkingDetails" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 <html xmlns="http://www.w3.org/1999/xhtml">
@@ -10,6 +10,7 @@
     <link rel="stylesheet" href="../jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css" />
     <link href="../CSS/jquery-DT-pagination.css" rel="stylesheet" type="text/css" />
     <link rel="stylesheet" href="../jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css" />
+    <script type="text/javascript" src="../js/Common.js"></script>
 </head>
 <body>
     <form id="form1" runat="server" style="width: 100%; height: 100%; box-sizing: border-box;">
@@ -27,8 +28,7 @@
         </div>
         <div id="divErrorMessage" style="display: none;">
         </div>
-        <asp:UpdatePanel ID="UpdatePanel1" runat="server" style="width: 100%; height: 100%;
-            box-sizing: border-box; padding: 0px;">
+        <asp:UpdatePanel ID="UpdatePanel1" runat="server">
             <ContentTemplate>
                 <div>
                     <table cellpadding="3" cellspacing="0" border="1" width="100%" class="AuditTable">
