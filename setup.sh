@@ -15,7 +15,7 @@ service postgresql start
 psql_admin() { su postgres -c "psql -qtA -c \"$1\""; }
 [ "$(psql_admin "SELECT 1 FROM pg_roles WHERE rolname = 'cas'")" = 1 ] || psql_admin "CREATE ROLE cas LOGIN PASSWORD 'cas'"
 [ "$(psql_admin "SELECT 1 FROM pg_database WHERE datname = 'cas'")" = 1 ] || psql_admin "CREATE DATABASE cas OWNER cas"
-PGPASSWORD=cas psql -h 127.0.0.1 -U cas -d cas -q -v ON_ERROR_STOP=1 -f src/App_Data/schema.sql
+PGPASSWORD=cas PGOPTIONS=--client-min-messages=warning psql -h 127.0.0.1 -U cas -d cas -q -v ON_ERROR_STOP=1 -f src/App_Data/schema.sql
 
 PATH="$root/stubs:$PATH" fastcgi-mono-server4 /applications=/:"$root/src" /socket=tcp:127.0.0.1:9000 >.site.log 2>&1 &
 site_pid=$!
