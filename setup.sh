@@ -7,7 +7,7 @@ cd "$root"
 if ! command -v fastcgi-mono-server4 >/dev/null || ! command -v nginx >/dev/null || ! command -v pg_ctlcluster >/dev/null ||
     [ ! -f /usr/lib/mono/4.5/Facades/netstandard.dll ]; then
     apt-get update -q
-    DEBIAN_FRONTEND=noninteractive apt-get install -y -q mono-fastcgi-server4 mono-devel nginx-light postgresql
+    DEBIAN_FRONTEND=noninteractive apt-get install -y -q mono-fastcgi-server4 mono-devel nginx-light postgresql curl
 fi
 dotnet build src/App.vbproj -nologo -v q
 
