@@ -27,10 +27,12 @@ Namespace Cylaza.Sysatro.CAS.Domain
                         New NpgsqlParameter("slno", CInt(objDto.IMC_Slno)), New NpgsqlParameter("doctype", objDto.ITC_Doc_Type),
                         New NpgsqlParameter("docno", objDto.ITC_Doc_No), New NpgsqlParameter("itcslno", CInt(objDto.ITC_SlNo)),
                         New NpgsqlParameter("itcode", objDto.IT_Code))
-                    Execute(tran, "UPDATE DEPTCONSUMPTIONMAST SET DEC_MARKSTATUS = @status WHERE DEC_SLNO = @slno",
-                        New NpgsqlParameter("status", sStatus), New NpgsqlParameter("slno", CInt(objDto.IMC_Slno)))
                 Next
                 If iMarked = 0 Then Return False
+                For Each sSlNo As String In ObjList.Select(Function(objDto) objDto.IMC_Slno).Distinct()
+                    Execute(tran, "UPDATE DEPTCONSUMPTIONMAST SET DEC_MARKSTATUS = @status WHERE DEC_SLNO = @slno",
+                        New NpgsqlParameter("status", sStatus), New NpgsqlParameter("slno", CInt(sSlNo)))
+                Next
                 tran.Commit()
                 Return True
             End Using
