@@ -67,6 +67,7 @@ Partial Class Indent_ConsumptionMarkingDetails
         Catch ex As Exception
             Dim obj As New GenFunction
             obj.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
+            obj.RunScript(Me, "ShowError('Error','Unable to load the consumption details');", True)
         End Try
     End Sub
 
