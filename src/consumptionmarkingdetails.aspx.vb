@@ -47,8 +47,7 @@ Partial Class Indent_ConsumptionMarkingDetails
 
                 For i As Integer = 0 To RptChildItemDetails.Items.Count - 1
                     objDto = objBll.Retrieve(objCriteria)(0)
-                    Dim precision As Decimal = System.Convert.ToDecimal(objDto.HospitalDecimal)
-                    DirectCast(RptChildItemDetails.Items(i).FindControl("ITN_MRP"), Label).Text = FormatNumber(DirectCast(RptChildItemDetails.Items(i).FindControl("ITN_MRP"), Label).Text, System.Convert.ToInt32(precision))
+                    DirectCast(RptChildItemDetails.Items(i).FindControl("ITN_MRP"), Label).Text = FormatNumber(DirectCast(RptChildItemDetails.Items(i).FindControl("ITN_MRP"), Label).Text, objDto.HospitalDecimal)
                 Next
 
                 Dim sOutlets As String = ""
